@@ -1,0 +1,44 @@
+' Stand-in for the maker's framework library TELTANORSystem.TELTANORNetBase, which can't be had:
+' its form printer and exception manager, with only the members that QuasaRa calls.
+Imports System.Net.Mail
+
+Public Class TELTANORFormPrinter
+    ''' <summary>
+    ''' Stand-in for the printer: the form is captured as a picture and written as a PNG into the
+    ''' Print folder under the data root.
+    ''' </summary>
+    Public Shared Sub PrintForm(ByVal pForm As Form, ByVal pLandscape As Boolean, ByVal pFitToPage As Boolean)
+        Dim folder As String = Path.Combine(TELTANORGlobal.TELTANORPathDataRoot, "Print")
+        Directory.CreateDirectory(folder)
+        Using picture As New Bitmap(pForm.Width, pForm.Height)
+            pForm.DrawToBitmap(picture, New Rectangle(0, 0, pForm.Width, pForm.Height))
+            picture.Save(Path.Combine(folder, pForm.Name & "_" & Now.ToString("yyyyMMdd_HHmmssfff") & ".png"), Imaging.ImageFormat.Png)
+        End Using
+    End Sub
+End Class
+
+Public Class TELTANORExceptionManager
+    ''' <summary>
+    ''' The type, message, inner exceptions and stack trace.
+    ''' </summary>
+    Public Shared Function GetExceptionDetail(ByVal ex As Exception) As String
+        Return ex.ToString
+    End Function
+
+    Public Shared Sub LogException(ByVal ex As Exception, ByVal pNotify As Boolean)
+        Directory.CreateDirectory(TELTANORGlobal.TELTANORPathDataRoot)
+        File.AppendAllText(Path.Combine(TELTANORGlobal.TELTANORPathDataRoot, "Error.log"), Now.ToString("s") & " " & GetExceptionDetail(ex) & Environment.NewLine)
+    End Sub
+
+    ''' <summary>
+    ''' Host, port and sender come from system.net/mailSettings in the program's config.
+    ''' </summary>
+    Public Shared Sub EmailException(ByVal ex As Exception)
+        Using mail As New MailMessage, smtp As New SmtpClient
+            mail.To.Add(TELTANORGlobal.GetTELTANORStringRes("ERRORMAIL"))
+            mail.Subject = TELTANORGlobal.ApplicationFriendlyName & " exception: " & ex.Message
+            mail.Body = GetExceptionDetail(ex)
+            smtp.Send(mail)
+        End Using
+    End Sub
+End Class
