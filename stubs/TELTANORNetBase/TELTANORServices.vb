@@ -4,14 +4,16 @@ Imports System.Net.Mail
 
 Public Class TELTANORFormPrinter
     ''' <summary>
-    ''' Stand-in for the printer: the form is captured as a picture and written as a PNG into the
-    ''' Print folder under the data root.
+    ''' Stand-in for the printer: the form's window is captured from the screen as a picture (under
+    ''' Mono, DrawToBitmap leaves out the child controls) and written as a PNG into the Print folder
+    ''' under the data root.
     ''' </summary>
     Public Shared Sub PrintForm(ByVal pForm As Form, ByVal pLandscape As Boolean, ByVal pFitToPage As Boolean)
         Dim folder As String = Path.Combine(TELTANORGlobal.TELTANORPathDataRoot, "Print")
         Directory.CreateDirectory(folder)
-        Using picture As New Bitmap(pForm.Width, pForm.Height)
-            pForm.DrawToBitmap(picture, New Rectangle(0, 0, pForm.Width, pForm.Height))
+        Dim area As Rectangle = Rectangle.Intersect(pForm.RectangleToScreen(pForm.ClientRectangle), Screen.FromControl(pForm).Bounds)
+        Using picture As New Bitmap(area.Width, area.Height), g As Graphics = Graphics.FromImage(picture)
+            g.CopyFromScreen(area.Location, Point.Empty, area.Size)
             picture.Save(Path.Combine(folder, pForm.Name & "_" & Now.ToString("yyyyMMdd_HHmmssfff") & ".png"), Imaging.ImageFormat.Png)
         End Using
     End Sub
