@@ -31,11 +31,12 @@ Public Class frmMain : Implements ITerminator
             _IsForcedTermination = True
         End If
 
+        MsgBox(msg, MsgBoxStyle.Exclamation)
         Me.Close()
     End Sub
     Private Sub Main()
 
-        CoreRoutines.SetupFormCaption(Me, TELTANORGlobal.ApplicationFriendlyName, TELTANORClass.UserDiName & " - " & TELTANORClass.UserDiName, "TELTANOR/OASIS")
+        CoreRoutines.SetupFormCaption(Me, TELTANORGlobal.ApplicationFriendlyName, TELTANORClass.UserDiNo & " - " & TELTANORClass.UserDiName, "TELTANOR/OASIS")
     End Sub
 
     Private Sub MenuItemClicked_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
@@ -65,6 +66,8 @@ Public Class frmMain : Implements ITerminator
             Case "Print Screen", "Print Screen [F11]"
                 cmdPrintScreen()
 
+            Case "About"
+                MsgBox(TELTANORGlobal.ApplicationFriendlyName & " v" & My.Application.Info.Version.ToString, MsgBoxStyle.Information)
 
             Case "Clear Selection [Ctrl+F1]"
 
@@ -72,6 +75,10 @@ Public Class frmMain : Implements ITerminator
         _isWorking = False
         Exit Sub
 
+    End Sub
+
+    Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode = Keys.F11 Then cmdCentral("Print Screen [F11]")
     End Sub
 
     Private Sub cmdPrintScreen()
@@ -142,6 +149,11 @@ Public Class frmMain : Implements ITerminator
 
         SetupIcons()
         Dim xTitle As String = TELTANORGlobal.ApplicationFriendlyName
+    End Sub
+
+    Private Sub tmrStatus_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrStatus.Tick
+        StatusBarSetMSG(tslTime, Now.ToLongTimeString)
+        StatusBarSetMSG(tslDate, Now.ToShortDateString)
     End Sub
 
     Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
