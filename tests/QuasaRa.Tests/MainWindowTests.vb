@@ -1,0 +1,54 @@
+''' <summary>
+''' The program's own EntryPoint.main runs on an STA thread of its own, as it starts for a user;
+''' each test hands its work to the main window's message loop.
+''' </summary>
+Public Class MainWindowTests
+    Private Shared ReadOnly _started As New Lazy(Of Boolean)(AddressOf StartProgram)
+
+    Private Shared Function StartProgram() As Boolean
+        Dim idle As New ManualResetEvent(False)
+        Dim ui As New Thread(Sub()
+                                 AddHandler Application.Idle, Sub() idle.Set()
+                                 EntryPoint.main(New String() {"PORT=29624", "SID=DEMO"})
+                             End Sub)
+        ui.IsBackground = True
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        Return idle.WaitOne(30000)
+    End Function
+
+    Private Shared Function OnWindow(Of T)(ByVal work As Func(Of T)) As T
+        Assert.True(_started.Value)
+        Return CType(_mainForm.Invoke(work), T)
+    End Function
+
+    <Fact>
+    Public Sub CaptionShowsFriendlyNameAndDistrict()
+        Dim caption As String = OnWindow(Function() _mainForm.Text)
+        Assert.StartsWith("QuasaRa", caption)
+        Assert.Contains(TELTANORGlobal.GetTELTANORStringRes("DINO") & " - " & TELTANORGlobal.GetTELTANORStringRes("DINAME"), caption)
+    End Sub
+
+    <Fact>
+    Public Sub F11PrintsTheWindowAndSaysSo()
+        Dim printFolder As String = Path.Combine(TELTANORGlobal.TELTANORPathDataRoot, "Print")
+        Dim before As Integer = If(Directory.Exists(printFolder), Directory.GetFiles(printFolder, "*.png").Length, 0)
+        Dim status As String = OnWindow(Function()
+                                            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(_mainForm, New Object() {New KeyEventArgs(Keys.F11)})
+                                            Return _mainForm.tslStatus.Text
+                                        End Function)
+        Assert.Equal("Screen print has been routed to local printer", status)
+        Assert.Equal(before + 1, Directory.GetFiles(printFolder, "*.png").Length)
+    End Sub
+
+    <Fact>
+    Public Sub StatusClockShowsTimeAndDate()
+        Dim shown As Boolean = False
+        For tries As Integer = 1 To 50
+            shown = OnWindow(Function() _mainForm.tslTime.Text <> "" And _mainForm.tslDate.Text = Now.ToShortDateString)
+            If shown Then Exit For
+            Thread.Sleep(100)
+        Next
+        Assert.True(shown)
+    End Sub
+End Class
