@@ -1,3 +1,7 @@
+' The main window's message loop runs on a thread of its own; the other tests wait rather than run
+' beside it.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The program's own EntryPoint.main runs on an STA thread of its own, as it starts for a user;
 ''' each test hands its work to the main window's message loop.
