@@ -12,7 +12,7 @@ Module modMain
          Dim ms As New MemoryStream()
          bf.Serialize(ms, data)
          ' False overwrites any existing file at path rather than appending to it.
-         My.Computer.FileSystem.WriteAllBytes(path, ms.GetBuffer(), False)
+         My.Computer.FileSystem.WriteAllBytes(path, ms.ToArray(), False)
       Catch ex As Exception
          Throw ex
       End Try

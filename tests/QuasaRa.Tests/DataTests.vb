@@ -105,6 +105,7 @@ Public Class DataTests
         SerializeToFile(fileName, New List(Of String) From {"PORT", "29624"})
         Using stream As New FileStream(fileName, FileMode.Open)
             Assert.Equal(New List(Of String) From {"PORT", "29624"}, New BinaryFormatter().Deserialize(stream))
+            Assert.Equal(stream.Length, stream.Position)
         End Using
     End Sub
 End Class
