@@ -136,9 +136,8 @@ Public Class ResultFile
 
                 Dim lTotalDays As Integer = 0
                 Try
-                    ' Formatting and reparsing drops the time of day, so only calendar days are
-                    ' counted.
-                    Dim ts1 As TimeSpan = CDate(String.Format("{0:MM/dd/yyyy}", CDate(drLast.Item("DateTime")))).Subtract(CDate(String.Format("{0:MM/dd/yyyy}", CDate(drInit.Item("DateTime")))))
+                    ' Date drops the time of day, so only calendar days are counted.
+                    Dim ts1 As TimeSpan = CDate(drLast.Item("DateTime")).Date.Subtract(CDate(drInit.Item("DateTime")).Date)
                     lTotalDays = ts1.Days
                 Catch ex As Exception
                 End Try

@@ -47,6 +47,9 @@ Public Class DataTests
 
     <Fact>
     Public Sub CustomerCountsComeFromFirstAndLastHistoryRows()
+        ' Day-first dates must not swap month and day in the day count.
+        Dim culture As Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
         Dim rf As New ResultFile
         rf.SetupFile(Path.Combine(_folder, "result.xml"))
         AddHistory(rf, "ACME", #12/11/2026 9:00:00 AM#, 190, 28, 14)
@@ -58,6 +61,7 @@ Public Class DataTests
         cf.AddRow("ACME", "Acme", "acme.example")
         cf.AddRow("NOHISTORY", "", "")
         cf.UpdateCustomerCounts(rf)
+        Thread.CurrentThread.CurrentCulture = culture
         Dim row As DataRow = cf.Data.Rows(0)
         ' Ten calendar days apart count both ends (11), less two weekend days a full week: 9.
         Assert.Equal(New Object() {#12/1/2026 5:00:00 PM#, "100", "10", "5", #12/11/2026 9:00:00 AM#, "190", "28", "14", 9, 10, 2, 1},
