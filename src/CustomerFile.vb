@@ -105,7 +105,8 @@ Public Class CustomerFile
     End Sub
 
     Public Sub WriteFile()
-        ' Any failure is swallowed, and the caller gets no sign that the file was not written.
+        ' A failed backup copy is ignored (there is none before the first write); any other
+        ' failure reaches the caller.
         Try
             Try
                 FileCopy(_FileName, _FileName & "_" & String.Format("{0:yyyyMMdd}", Now.Date) & "_" & String.Format("{0:00}", Now.Hour) & String.Format("{0:00}", Now.Minute) & String.Format("{0:00}", Now.Second) & ".bak")
@@ -114,10 +115,14 @@ Public Class CustomerFile
             Dim writer As StreamWriter
             Dim serializer As XmlSerializer
             writer = New StreamWriter(_FileName)
-            serializer = New XmlSerializer(_ds.GetType)
-            serializer.Serialize(writer, _ds)
-            writer.Close()
+            Try
+                serializer = New XmlSerializer(_ds.GetType)
+                serializer.Serialize(writer, _ds)
+            Finally
+                writer.Close()
+            End Try
         Catch exw As Exception
+            Throw
         End Try
     End Sub
 
@@ -128,11 +133,15 @@ Public Class CustomerFile
                 Dim fs As FileStream = New FileStream(_FileName, FileMode.Open)
                 ' Columns now come from the file, so an older file lacks the later columns
                 ' until AddNewColumns runs.
-                _ds = CType(serializer.Deserialize(fs), DataSet)
-                fs.Close()
+                Try
+                    _ds = CType(serializer.Deserialize(fs), DataSet)
+                Finally
+                    fs.Close()
+                End Try
                 AddNewColumns()
             End If
         Catch rex As Exception
+            Throw
         End Try
     End Sub
 

@@ -48,10 +48,14 @@ Public Class DataFile
         Try
             Dim fsObj As StreamWriter
             fsObj = New StreamWriter(_FileName)
-            Dim s As New XmlSerializer(_ds.GetType)
-            s.Serialize(fsObj, _ds)
-            fsObj.Close()
+            Try
+                Dim s As New XmlSerializer(_ds.GetType)
+                s.Serialize(fsObj, _ds)
+            Finally
+                fsObj.Close()
+            End Try
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -61,10 +65,14 @@ Public Class DataFile
                 Dim fs As FileStream
                 Dim x As New XmlSerializer(_ds.GetType)
                 fs = New System.IO.FileStream(_FileName, System.IO.FileMode.Open)
-                _ds = CType(x.Deserialize(fs), DataSet)
-                fs.Close()
+                Try
+                    _ds = CType(x.Deserialize(fs), DataSet)
+                Finally
+                    fs.Close()
+                End Try
             End If
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -80,6 +88,7 @@ Public Class DataFile
             pRF.ReplaceRow(pServer, pPort, lTotalLogins, lTotalJobs, lTotalModules)
             pRF.WriteFile()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

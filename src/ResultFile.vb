@@ -8,6 +8,8 @@ Imports System.Xml.Serialization
 Public Class ResultFile
     Private _FileName As String = ""
     Private _ds As DataSet
+    ' Why the file could not be read; WriteFile then refuses, so the history in it is not replaced.
+    Private _ReadError As Exception
 
     Public ReadOnly Property FileName() As String
         Get
@@ -63,28 +65,38 @@ Public Class ResultFile
 
     Public Sub WriteFile()
         Try
+            If _ReadError IsNot Nothing Then Throw _ReadError
             Dim fsObj As StreamWriter
             fsObj = New StreamWriter(_FileName)
-            Dim s As New XmlSerializer(_ds.GetType)
-            s.Serialize(fsObj, _ds)
-            fsObj.Close()
+            Try
+                Dim s As New XmlSerializer(_ds.GetType)
+                s.Serialize(fsObj, _ds)
+            Finally
+                fsObj.Close()
+            End Try
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
     Public Sub ReadFile()
         Try
+            _ReadError = Nothing
             If File.Exists(_FileName) Then
                 Dim fs As FileStream
                 Dim x As New XmlSerializer(_ds.GetType)
                 fs = New System.IO.FileStream(_FileName, System.IO.FileMode.Open)
                 ' The deserialized data set replaces the one built in SetupFile, so Data
                 ' afterwards returns the table read from the file.
-                _ds = CType(x.Deserialize(fs), DataSet)
-                fs.Close()
+                Try
+                    _ds = CType(x.Deserialize(fs), DataSet)
+                Finally
+                    fs.Close()
+                End Try
                 AddNewColumns()
             End If
         Catch ex As Exception
+            _ReadError = ex
         End Try
     End Sub
 

@@ -87,6 +87,18 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub FailedReadsAndWritesAreReportedAndKeepTheFiles()
+        ' A history file that can't be read is not replaced by the new totals alone.
+        Dim resultName As String = Path.Combine(_folder, "result.xml")
+        File.WriteAllText(resultName, "not xml")
+        Assert.ThrowsAny(Of Exception)(Sub() ResultsOf("D1,LAST-LOGIN-TIME,", LoginLine(12)))
+        Assert.Equal("not xml", File.ReadAllText(resultName))
+        Dim cf As New CustomerFile
+        cf.SetupFile(Path.Combine(_folder, "missing", "customers.xml"))
+        Assert.ThrowsAny(Of Exception)(Sub() cf.WriteFile())
+    End Sub
+
+    <Fact>
     Public Sub OlderCustomerFileGetsTheLaterColumns()
         Dim fileName As String = Path.Combine(_folder, "customers.xml")
         Dim older As New DataSet
