@@ -62,17 +62,20 @@ Public Class frmMain : Implements ITerminator
         _isWorking = True
         Debug.Print(strCommand)
 
-        Select Case strCommand.Trim
-            Case "Print Screen", "Print Screen [F11]"
-                cmdPrintScreen()
+        Try
+            Select Case strCommand.Trim
+                Case "Print Screen", "Print Screen [F11]"
+                    cmdPrintScreen()
 
-            Case "About"
-                MsgBox(TELTANORGlobal.ApplicationFriendlyName & " v" & My.Application.Info.Version.ToString, MsgBoxStyle.Information)
+                Case "About"
+                    MsgBox(TELTANORGlobal.ApplicationFriendlyName & " v" & My.Application.Info.Version.ToString, MsgBoxStyle.Information)
 
-            Case "Clear Selection [Ctrl+F1]"
+                Case "Clear Selection [Ctrl+F1]"
 
-        End Select
-        _isWorking = False
+            End Select
+        Finally
+            _isWorking = False
+        End Try
         Exit Sub
 
     End Sub

@@ -33,16 +33,54 @@ Public Class MainWindowTests
         Assert.Contains(TELTANORGlobal.GetTELTANORStringRes("DINO") & " - " & TELTANORGlobal.GetTELTANORStringRes("DINAME"), caption)
     End Sub
 
+    Private Shared Sub PressF11()
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(_mainForm, New Object() {New KeyEventArgs(Keys.F11)})
+    End Sub
+
+    Private Shared Function PrintCount() As Integer
+        Dim printFolder As String = Path.Combine(TELTANORGlobal.TELTANORPathDataRoot, "Print")
+        Return If(Directory.Exists(printFolder), Directory.GetFiles(printFolder, "*.png").Length, 0)
+    End Function
+
     <Fact>
     Public Sub F11PrintsTheWindowAndSaysSo()
-        Dim printFolder As String = Path.Combine(TELTANORGlobal.TELTANORPathDataRoot, "Print")
-        Dim before As Integer = If(Directory.Exists(printFolder), Directory.GetFiles(printFolder, "*.png").Length, 0)
+        Dim before As Integer = PrintCount()
         Dim status As String = OnWindow(Function()
-                                            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(_mainForm, New Object() {New KeyEventArgs(Keys.F11)})
+                                            PressF11()
                                             Return _mainForm.tslStatus.Text
                                         End Function)
         Assert.Equal("Screen print has been routed to local printer", status)
-        Assert.Equal(before + 1, Directory.GetFiles(printFolder, "*.png").Length)
+        Assert.Equal(before + 1, PrintCount())
+    End Sub
+
+    <Fact>
+    Public Sub CommandsStillRunAfterOneFails()
+        Dim before As Integer = PrintCount()
+        Dim failed As Boolean = OnWindow(Function()
+                                             Dim home As Integer = _mainForm.Left
+                                             Dim threw As Boolean = False
+                                             ' Off the screen the window can't be captured, so that print throws.
+                                             _mainForm.Left = -10000
+                                             Try
+                                                 PressF11()
+                                             Catch ex As Exception
+                                                 threw = True
+                                             End Try
+                                             _mainForm.Left = home
+                                             PressF11()
+                                             Return threw
+                                         End Function)
+        Assert.True(failed)
+        Assert.Equal(before + 1, PrintCount())
+    End Sub
+
+    <Fact>
+    Public Sub DisposedWindowIsReleased()
+        Assert.True(OnWindow(Function()
+                                 Dim window As New frmMain
+                                 window.Dispose()
+                                 Return window.IsDisposed
+                             End Function))
     End Sub
 
     <Fact>
