@@ -76,7 +76,6 @@ Public Class frmMain : Implements ITerminator
         Finally
             _isWorking = False
         End Try
-        Exit Sub
 
     End Sub
 
@@ -151,7 +150,6 @@ Public Class frmMain : Implements ITerminator
         tmrStatus.Enabled = True
 
         SetupIcons()
-        Dim xTitle As String = TELTANORGlobal.ApplicationFriendlyName
     End Sub
 
     Private Sub tmrStatus_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrStatus.Tick
