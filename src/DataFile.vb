@@ -85,7 +85,7 @@ Public Class DataFile
             Dim lTotalLogins As Integer = GetTotalLogins()
             Dim lTotalJobs As Integer = GetTotalJobs()
             Dim lTotalModules As Integer = GetTotalModules()
-            pRF.ReplaceRow(pServer, pPort, lTotalLogins, lTotalJobs, lTotalModules)
+            pRF.AddRow(pServer, pPort, lTotalLogins, lTotalJobs, lTotalModules)
             pRF.WriteFile()
         Catch ex As Exception
             Throw

@@ -49,7 +49,7 @@ Public Class ResultFile
     ''' Always appends a new row stamped with the current time. Earlier rows for the server are
     ''' kept, so the history grows with each run.
     ''' </summary>
-    Public Sub ReplaceRow(ByVal pServer As String, ByVal pPort As String, ByVal pTotalLogins As Integer, ByVal pTotalJobs As Integer, ByVal pTotalModules As Integer)
+    Public Sub AddRow(ByVal pServer As String, ByVal pPort As String, ByVal pTotalLogins As Integer, ByVal pTotalJobs As Integer, ByVal pTotalModules As Integer)
         Try
             Dim dr As DataRow = _ds.Tables("Data").NewRow
             dr("Server") = pServer
