@@ -179,9 +179,9 @@ Public Class CustomerFile
                 pRF.UpdateCustomerCounts(row)
             Catch
             End Try
-            ' Table lookup ignores case, so "data" finds "Data". Changes are committed after
-            ' every row, and a row whose update throws does not stop the loop.
-            _ds.Tables("data").AcceptChanges()
+            ' Changes are committed after every row, and a row whose update throws does not
+            ' stop the loop.
+            _ds.Tables("Data").AcceptChanges()
 
         Next
     End Sub
